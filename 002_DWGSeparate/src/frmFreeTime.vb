@@ -8,7 +8,7 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports AutoCAD = Autodesk.AutoCAD.ApplicationServices.Application
 
 Public Class frmFreeTime
-    Public frmMain As PYC_FrmAds
+    Public frmMain As BRAVETIX_FrmAds
     Public time As Integer
 
     Private Sub frmFreeTime_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -1,0 +1,64 @@
+// Stands in for AutoCAD's Autodesk.AutoCAD.ApplicationServices: the application, its documents and
+// its dialogs. Documents are read from the text drawing files described in the README.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+using Autodesk.AutoCAD.DatabaseServices;
+using Autodesk.AutoCAD.EditorInput;
+using Autodesk.AutoCAD.Interop;
+
+namespace Autodesk.AutoCAD.ApplicationServices
+{
+    public static class Application
+    {
+        public static AcadApplication AcadApplication { get; } = new AcadApplication();
+        public static DocumentCollection DocumentManager { get; } = new DocumentCollection();
+
+        public static DialogResult ShowModalDialog(Form formToShow)
+        {
+            return formToShow.ShowDialog();
+        }
+
+        // The host's console stands for AutoCAD's alert box.
+        public static void ShowAlertDialog(string message)
+        {
+            Console.WriteLine(message);
+        }
+    }
+
+    public class DocumentCollection
+    {
+        private readonly List<Document> documents = new List<Document>();
+
+        internal Document Active { get; private set; }
+
+        // Reads the drawing and makes it the active document.
+        public Document Open(string fileName, bool forReadOnly)
+        {
+            var doc = new Document(fileName, Database.Read(fileName));
+            documents.Add(doc);
+            Active = doc;
+            return doc;
+        }
+
+        internal void Close(Document doc)
+        {
+            documents.Remove(doc);
+            Active = documents.LastOrDefault();
+        }
+    }
+
+    public class Document
+    {
+        internal Document(string fileName, Database database)
+        {
+            Database = database;
+            AcadDocument = new AcadDocument(this, fileName);
+        }
+
+        internal Database Database { get; }
+        public AcadDocument AcadDocument { get; }
+        public Editor Editor { get; } = new Editor();
+    }
+}
