@@ -1,0 +1,37 @@
+Imports System.IO
+Imports DWGSeparate.DWGSeparate
+Imports Xunit
+
+Public Class UpdateTests
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    ''' <summary>
+    ''' An add-in folder at version 4.0.1.20131226 whose update source publishes the given version,
+    ''' or does not exist when it is Nothing.
+    ''' </summary>
+    Private Function AddInFolder(ByVal published As String) As String
+        Directory.CreateDirectory(Path.Combine(dir, "source"))
+        File.WriteAllText(Path.Combine(dir, "BRAVETIXVersion.xml"), "<BRAVETIXVersion><Version>4.0.1.20131226</Version><UpdateSource>source</UpdateSource></BRAVETIXVersion>")
+        If published IsNot Nothing Then
+            File.WriteAllText(Path.Combine(dir, "source", "BRAVETIXVersion.xml"), "<BRAVETIXVersion><Version>" & published & "</Version></BRAVETIXVersion>")
+        End If
+        Return dir
+    End Function
+
+    <Fact>
+    Public Sub UpdateAsksOnlyForANewerVersion()
+        Dim folder As String = AddInFolder("4.0.1.20131226")
+        Assert.Empty(CloseDialogs(Sub() CheckVersionFunc.CheckVersionForUpdate(folder, "BRAVETIXVersion.xml", "\BRAVETIXAutoUpdate.exe", "更新", "有新版本")))
+        AddInFolder("4.0.2.20140101")
+        ' Closing the question answers other than Yes, so the updater does not start.
+        Assert.Equal({"有新版本"}, CloseDialogs(Sub() CheckVersionFunc.CheckVersionForUpdate(folder, "BRAVETIXVersion.xml", "\BRAVETIXAutoUpdate.exe", "更新", "有新版本")))
+    End Sub
+
+    <Fact>
+    Public Sub ManualCheckReportsAnUnreachableSourceAndACurrentVersion()
+        Dim folder As String = AddInFolder(Nothing)
+        Assert.Equal({"网络访问失败，请重新尝试!"}, CloseDialogs(Sub() CheckVersionFunc.CheckVersionForAppRoleUpdate(folder, "BRAVETIXVersion.xml", "\BRAVETIXAutoUpdate.exe", "更新", "有新版本")))
+        AddInFolder("4.0.0.1")
+        Assert.Equal({"当前已经是最新版本!"}, CloseDialogs(Sub() CheckVersionFunc.CheckVersionForAppRoleUpdate(folder, "BRAVETIXVersion.xml", "\BRAVETIXAutoUpdate.exe", "更新", "有新版本")))
+    End Sub
+End Class
