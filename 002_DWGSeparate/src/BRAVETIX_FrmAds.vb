@@ -9,12 +9,11 @@ Public Class BRAVETIX_FrmAds
 
     Private Sub BRAVETIX_FrmAds_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         If num = 0 Then
-            ' Modal, so the dialog can't be used before frmFreeTime is closed; with no days left
-            ' it closes this dialog too.
+            ' Owned by this dialog; when no days are left, closing it closes this dialog too.
             Dim frm As New frmFreeTime
             frm.frmMain = Me
             frm.time = AppRoleV1.RoleConfig.GetFreeTime(AppRoleV1.Login.lname)
-            frm.ShowDialog(Me)
+            frm.Show(Me)
         End If
     End Sub
 End Class

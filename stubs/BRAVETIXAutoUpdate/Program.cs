@@ -10,7 +10,8 @@ namespace BRAVETIXAutoUpdate
     {
         public static void Main()
         {
-            string folder = AppDomain.CurrentDomain.BaseDirectory;
+            // The plug-in starts it as folder + "\BRAVETIXAutoUpdate.exe", which Mono keeps in the path as it is.
+            string folder = Path.GetDirectoryName(typeof(Program).Assembly.Location.Replace('\\', Path.DirectorySeparatorChar));
             XElement installed = XElement.Load(Path.Combine(folder, "BRAVETIXVersion.xml"));
             string source = Path.GetFullPath(Path.Combine(folder, (string)installed.Element("UpdateSource")));
             foreach (string file in Directory.GetFiles(source, "*", SearchOption.AllDirectories))
