@@ -7,7 +7,13 @@ Imports Xunit
 Imports Acad = Autodesk.AutoCAD.ApplicationServices.Application
 
 Public Class PluginTests
+    Implements IDisposable
+
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(dir, True)
+    End Sub
 
     Public Sub New()
         Directory.CreateDirectory(dir)
@@ -22,10 +28,15 @@ Public Class PluginTests
     ''' <summary>
     ''' The boxes that SeparateDrawing finds in the drawing.
     ''' </summary>
-    Private Function Frames(ByVal cmd As DWGSeparate_Commands, ByVal file As String) As List(Of IEnvelope)
+    Private Function Frames(ByVal file As String) As List(Of IEnvelope)
+        Dim cmd As New DWGSeparate_Commands()
         Dim doc = Acad.DocumentManager.Open(file, True)
         CallPrivate(cmd, "SeparateDrawing", doc)
         doc.AcadDocument.Close(False)
+        Return Extents(cmd)
+    End Function
+
+    Private Function Extents(ByVal cmd As DWGSeparate_Commands) As List(Of IEnvelope)
         Return CType(GetType(DWGSeparate_Commands).GetField("topLevelExtents", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cmd), List(Of IEnvelope))
     End Function
 
@@ -40,7 +51,7 @@ Public Class PluginTests
         CallPrivate(cmd, "SeparateDrawing", doc)
         Dim fileNumber As Integer = 1
         Dim count As Integer = 0
-        For Each env As IEnvelope In CType(GetType(DWGSeparate_Commands).GetField("topLevelExtents", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cmd), List(Of IEnvelope))
+        For Each env As IEnvelope In Extents(cmd)
             Dim exportArgs() As Object = {env, Nothing}
             If CallPrivate(cmd, "isExportDWG", exportArgs) Then
                 Dim nameArgs() As Object = {acDoc, env, fileNumber}
@@ -97,15 +108,15 @@ Public Class PluginTests
 
     <Fact>
     Public Sub SlantedLinesAndLeadersGiveNoBox()
-        Assert.Empty(Frames(New DWGSeparate_Commands(), Drawing("a.dwg", "Line 0 0 10 10", "Leader 20 0 30 10")))
+        Assert.Empty(Frames(Drawing("a.dwg", "Line 0 0 10 10", "Leader 20 0 30 10")))
     End Sub
 
     <Fact>
     Public Sub BoxesMergeWhenTheyTouchAtACornerOnly()
-        Dim corner = Frames(New DWGSeparate_Commands(), Drawing("a.dwg", "Polyline 0 0 10 10", "Polyline 10 10 20 20"))
+        Dim corner = Frames(Drawing("a.dwg", "Polyline 0 0 10 10", "Polyline 10 10 20 20"))
         Assert.Equal({0.0, 0.0, 20.0, 20.0}, {corner.Single().MinX, corner.Single().MinY, corner.Single().MaxX, corner.Single().MaxY})
-        Assert.Equal(2, Frames(New DWGSeparate_Commands(), Drawing("b.dwg", "Polyline 0 0 10 10", "Polyline 10 0 20 10")).Count)
-        Dim inner = Frames(New DWGSeparate_Commands(), Drawing("c.dwg", "Polyline 0 0 100 100", "BlockReference 10 10 20 20"))
+        Assert.Equal(2, Frames(Drawing("b.dwg", "Polyline 0 0 10 10", "Polyline 10 0 20 10")).Count)
+        Dim inner = Frames(Drawing("c.dwg", "Polyline 0 0 100 100", "BlockReference 10 10 20 20"))
         Assert.Equal(100.0, inner.Single().MaxX)
     End Sub
 

@@ -3,11 +3,17 @@ Imports DWGSeparate.DWGSeparate
 Imports Xunit
 
 Public Class UpdateTests
+    Implements IDisposable
+
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(dir, True)
+    End Sub
 
     ''' <summary>
     ''' An add-in folder at version 4.0.1.20131226 whose update source publishes the given version,
-    ''' or does not exist when it is Nothing.
+    ''' or publishes none when it is Nothing.
     ''' </summary>
     Private Function AddInFolder(ByVal published As String) As String
         Directory.CreateDirectory(Path.Combine(dir, "source"))
