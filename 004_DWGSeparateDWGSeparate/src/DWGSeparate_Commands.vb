@@ -72,11 +72,11 @@ Public Class DWGSeparate_Commands
                         Dim ents As AcadSelectionSet
                         If isExportDWG(exDwgRect, ents) Then
                             ThisFileName = GetDesFileName(ThisDrawing, exDwgRect, FileNumber) '默认是当前文件名
-                            ExportDWG(ThisDrawing, ents, Fr.TextBox1.Text + "\" + ThisFileName + ".dwg")
+                            ' Only a sheet that was written is counted.
+                            If ExportDWG(ThisDrawing, ents, Fr.TextBox1.Text + "\" + ThisFileName + ".dwg") Then kaiS += 1
                             ' Deleting the set frees the "RectEntity" name for the next frame's
                             ' selection.
                             ents.Delete()    ' 保持每个选择集，不保存成选择集
-                            kaiS += 1
                         End If
                     Next
 
@@ -124,9 +124,8 @@ Public Class DWGSeparate_Commands
                             Dim ents As AcadSelectionSet
                             If isExportDWG(exDwgRect, ents) Then
                                 ThisFileName = GetDesFileName(ThisDrawing, exDwgRect, FileNumber) '默认是当前文件名
-                                ExportDWG(ThisDrawing, ents, FrNoAds.TextBox1.Text + "\" + ThisFileName + ".dwg")
+                                If ExportDWG(ThisDrawing, ents, FrNoAds.TextBox1.Text + "\" + ThisFileName + ".dwg") Then kaiS += 1
                                 ents.Delete()    ' 保持每个选择集，不保存成选择集
-                                kaiS += 1
                             End If
                         Next
 
@@ -357,9 +356,9 @@ L0:
         For i As Integer = 0 To cList.Count - 1
             Dim IsExit As Boolean = False
             For j As Integer = 0 To cList.Count - 1
-                ' Envelope.Contains counts an equal box as contained, so two identical frames
-                ' exclude each other and neither is kept.
-                If i <> j AndAlso cList(j).Contains(cList(i)) Then
+                ' Envelope.Contains counts an equal box as contained, so of two identical frames
+                ' only the first is kept.
+                If i <> j AndAlso cList(j).Contains(cList(i)) AndAlso (j < i OrElse Not cList(i).Contains(cList(j))) Then
                     IsExit = True
                     Exit For ' 已有这样一个能完全包含框，不加入列表该框
                 End If

@@ -1,6 +1,6 @@
 // Stands in for AutoCAD as the program that loads the plug-in: it loads the plug-in DLL, calls
 // Initialize on its IExtensionApplication class, shows the menus and toolbars, then runs the commands
-// typed at its prompt until the input ends.
+// typed at its prompt until the input ends or a command quits it.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -42,9 +42,11 @@ namespace AcadHost
                 Console.WriteLine("Menu " + menu.Name + ": " + string.Join(", ", menu.Select(i => i.Label)));
             foreach (var toolbar in Application.AcadApplication.MenuGroups.Item("acad").Toolbars)
                 Console.WriteLine("Toolbar " + toolbar.Name + ": " + string.Join(", ", toolbar.Select(i => i.Name)));
+            bool quit = false;
+            Application.BeginQuit += (sender, e) => quit = true;
             Console.Write("Command: ");
             string line;
-            while ((line = Console.ReadLine()) != null)
+            while (!quit && (line = Console.ReadLine()) != null)
             {
                 string name = line.Trim();
                 if (name.Length > 0 && !host.Run(name))

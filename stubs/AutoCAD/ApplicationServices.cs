@@ -20,6 +20,16 @@ namespace Autodesk.AutoCAD.ApplicationServices
             return formToShow.ShowDialog();
         }
 
+        // Raised by Quit; the host ends its prompt once the running command returns.
+        public static event EventHandler BeginQuit;
+
+        // AutoCAD asks to save each drawing with unsaved changes, then ends; the stand-in's drawings
+        // hold no changes, so it only tells the host to end.
+        public static void Quit()
+        {
+            BeginQuit?.Invoke(null, EventArgs.Empty);
+        }
+
         // The host's console stands for AutoCAD's alert box.
         public static void ShowAlertDialog(string message)
         {

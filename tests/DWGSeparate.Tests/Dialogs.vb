@@ -5,10 +5,11 @@ Imports System.Windows.Forms
 
 Public Module Dialogs
     ''' <summary>
-    ''' Runs the action and closes, newest first, every form but keep that opens meanwhile; gives the
-    ''' message of each message box and the name of each other form that it closed.
+    ''' Runs the action and closes, newest first, every form but keep that opens meanwhile, or answers
+    ''' it when an answer is given; gives the message of each message box and the name of each other
+    ''' form that it closed.
     ''' </summary>
-    Public Function CloseDialogs(ByVal action As Action, Optional ByVal keep As Form = Nothing) As List(Of String)
+    Public Function CloseDialogs(ByVal action As Action, Optional ByVal keep As Form = Nothing, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
         Dim seen As New List(Of String)
         Using timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
@@ -17,7 +18,7 @@ Public Module Dialogs
                                        Dim last As Form = open.Last()
                                        Dim text = last.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                        seen.Add(If(text Is Nothing, last.Name, CStr(text.GetValue(last))))
-                                       last.Close()
+                                       If answer = DialogResult.None Then last.Close() Else last.DialogResult = answer
                                    End Sub
             timer.Start()
             action()

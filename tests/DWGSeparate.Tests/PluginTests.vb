@@ -118,6 +118,7 @@ Public Class PluginTests
         Assert.Equal(2, Frames(Drawing("b.dwg", "Polyline 0 0 10 10", "Polyline 10 0 20 10")).Count)
         Dim inner = Frames(Drawing("c.dwg", "Polyline 0 0 100 100", "BlockReference 10 10 20 20"))
         Assert.Equal(100.0, inner.Single().MaxX)
+        Assert.Single(Frames(Drawing("d.dwg", "BlockReference 0 0 100 50", "BlockReference 0 0 100 50")))
     End Sub
 
     <Fact>

@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Windows.Forms
+Imports Acad = Autodesk.AutoCAD.ApplicationServices.Application
 Imports DWGSeparate.DWGSeparate
 Imports Xunit
 
@@ -31,6 +33,30 @@ Public Class UpdateTests
         AddInFolder("4.0.2.20140101")
         ' Closing the question answers other than Yes, so the updater does not start.
         Assert.Equal({"有新版本"}, CloseDialogs(Sub() CheckVersionFunc.CheckVersionForUpdate(folder, "BRAVETIXVersion.xml", "\BRAVETIXAutoUpdate.exe", "更新", "有新版本")))
+    End Sub
+
+    <Fact>
+    Public Sub YesStartsTheUpdaterAndQuitsTheHostInsteadOfKillingIt()
+        Dim quits As Integer = 0
+        Dim onQuit As EventHandler = Sub() quits += 1
+        AddHandler Acad.BeginQuit, onQuit
+        Try
+            For Each check As Action(Of String, String, String, String, String) In New Action(Of String, String, String, String, String)() {AddressOf CheckVersionFunc.CheckVersionForUpdate, AddressOf CheckVersionFunc.CheckVersionForAppRoleUpdate}
+                Dim folder As String = AddInFolder("4.0.2.20140101")
+                File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRAVETIXAutoUpdate.exe"), Path.Combine(folder, "BRAVETIXAutoUpdate.exe"), True)
+                Assert.Equal({"有新版本"}, CloseDialogs(Sub() check(folder, "BRAVETIXVersion.xml", "\BRAVETIXAutoUpdate.exe", "更新", "有新版本"), answer:=DialogResult.Yes))
+                ' The updater installs the source's version file into the add-in folder.
+                Dim waited As Integer = 0
+                Do Until File.ReadAllText(Path.Combine(folder, "BRAVETIXVersion.xml")).Contains("4.0.2") OrElse waited > 300
+                    Threading.Thread.Sleep(100)
+                    waited += 1
+                Loop
+                Assert.DoesNotContain("<UpdateSource>", File.ReadAllText(Path.Combine(folder, "BRAVETIXVersion.xml")))
+            Next
+        Finally
+            RemoveHandler Acad.BeginQuit, onQuit
+        End Try
+        Assert.Equal(2, quits)
     End Sub
 
     <Fact>

@@ -22,9 +22,9 @@ Namespace DWGSeparate
                     info.WindowStyle = ProcessWindowStyle.Normal
 
                     Process.Start(info)
-                    ' Kill ends the host at once. No Terminate call or save prompt runs, so
-                    ' unsaved drawings are lost.
-                    System.Diagnostics.Process.GetCurrentProcess().Kill()
+                    ' Quit shuts the host down, asking to save each drawing with unsaved changes,
+                    ' so the updater can replace the add-in's files.
+                    Application.Quit()
 
 
                 End If
@@ -46,7 +46,7 @@ Namespace DWGSeparate
                     info.WindowStyle = ProcessWindowStyle.Normal
 
                     Process.Start(info)
-                    System.Diagnostics.Process.GetCurrentProcess().Kill()
+                    Application.Quit()
 
 
                 End If

@@ -67,11 +67,11 @@ Public Class DWGSeparate_Commands
                         Dim rectEntity As Autodesk.AutoCAD.Interop.AcadSelectionSet
                         If isExportDWG(mycachedEntity, rectEntity) = True Then
                             Dim DesFileName As String = GetDesFileName(acDoc, mycachedEntity, FileNumber)
-                            ExportDWG(acDoc, rectEntity, F_Ads.TextBox1.Text & "\" & DesFileName & ".dwg")
+                            ' Only a sheet that was written is counted.
+                            If ExportDWG(acDoc, rectEntity, F_Ads.TextBox1.Text & "\" & DesFileName & ".dwg") Then IsPrintNumber_Child = IsPrintNumber_Child + 1
                             ' Frees the name "RectEntity" so the next isExportDWG call can add the
                             ' set again.
                             rectEntity.Delete()
-                            IsPrintNumber_Child = IsPrintNumber_Child + 1
                         End If
                     Next
                     IsPrintNumber = IsPrintNumber + IsPrintNumber_Child
@@ -109,9 +109,8 @@ Public Class DWGSeparate_Commands
                             Dim rectEntity As Autodesk.AutoCAD.Interop.AcadSelectionSet
                             If isExportDWG(mycachedEntity, rectEntity) = True Then
                                 Dim DesFileName As String = GetDesFileName(acDoc, mycachedEntity, FileNumber)
-                                ExportDWG(acDoc, rectEntity, F_Ads.TextBox1.Text & "\" & DesFileName & ".dwg")
+                                If ExportDWG(acDoc, rectEntity, F_Ads.TextBox1.Text & "\" & DesFileName & ".dwg") Then IsPrintNumber_Child = IsPrintNumber_Child + 1
                                 rectEntity.Delete()
-                                IsPrintNumber_Child = IsPrintNumber_Child + 1
                             End If
                         Next
                         IsPrintNumber = IsPrintNumber + IsPrintNumber_Child
@@ -357,12 +356,12 @@ errLine:
                                          Where env.MinX <> env.MaxX And env.MinY <> env.MaxY).ToList()
 
         topLevelExtents.Clear()
-        ' Keeps only boxes not contained in any other box. Two identical boxes contain each other,
-        ' so both are dropped.
+        ' Keeps only boxes not contained in any other box. Of two identical boxes, which contain
+        ' each other, the first is kept.
         For i As Integer = 0 To envs.Count - 1
             Dim quit As Boolean = False
             For j As Integer = 0 To envs.Count - 1
-                If i <> j AndAlso envs(j).Contains(envs(i)) Then
+                If i <> j AndAlso envs(j).Contains(envs(i)) AndAlso (j < i OrElse Not envs(i).Contains(envs(j))) Then
                     quit = True
                     Exit For
                 End If
