@@ -25,7 +25,6 @@ Public Class DWGSeparate_Commands
         ' -1 means the rights check failed or was declined; nothing further runs.
         If RightNumber < 0 Then Return
 
-        Dim thisApp As AcadApplication = CType(Application.AcadApplication, AcadApplication)
         ' 广告用户的程序
         Dim Fr As BRAVETIX_FrmAds
         If RightNumber = 0 Then
@@ -332,7 +331,6 @@ L0:
     ' ******************************************************************************
     Private Function SeparateDrawing(ByVal doc As Document) As Boolean
         Dim db As Database = HostApplicationServices.WorkingDatabase
-        Dim ed As Editor = doc.Editor
         Dim tr As Transaction = db.TransactionManager.StartTransaction()
         Dim bt As BlockTable = CType(tr.GetObject(db.BlockTableId, OpenMode.ForRead), BlockTable)
         Dim msId As ObjectId = bt(BlockTableRecord.ModelSpace)

@@ -32,7 +32,6 @@ Public Class DWGSeparate_Commands
         If RightNumber < 0 Then
             Exit Sub
         End If
-        Dim acApp As Autodesk.AutoCAD.Interop.AcadApplication = Autodesk.AutoCAD.ApplicationServices.Application.AcadApplication
         If RightNumber = 0 Then
             Dim F_Ads As New BRAVETIX_FrmAds
             F_Ads._RightFlag = RightNumber
@@ -59,14 +58,14 @@ Public Class DWGSeparate_Commands
                     ReplaceNotExistsStyleFile(acDoc)
                     SeparateDrawing(acDocT)
                     ' Restarts at 1 for each source file; GetDesFileName advances it by reference
-                    ' only for frames that are exported, so the numbers have no gaps.
+                    ' only for frames that pass isExportDWG, so skipped frames leave no gaps.
                     Dim FileNumber As Integer = 1
                     Dim IsPrintNumber_Child As Integer = 0
                     '记录每张图纸所拆分的张数
-                    For Each mycachedEntity As IEnvelope In topLevelExtents
+                    For Each frameBox As IEnvelope In topLevelExtents
                         Dim rectEntity As Autodesk.AutoCAD.Interop.AcadSelectionSet
-                        If isExportDWG(mycachedEntity, rectEntity) = True Then
-                            Dim DesFileName As String = GetDesFileName(acDoc, mycachedEntity, FileNumber)
+                        If isExportDWG(frameBox, rectEntity) = True Then
+                            Dim DesFileName As String = GetDesFileName(acDoc, frameBox, FileNumber)
                             ' Only a sheet that was written is counted.
                             If ExportDWG(acDoc, rectEntity, F_Ads.TextBox1.Text & "\" & DesFileName & ".dwg") Then IsPrintNumber_Child = IsPrintNumber_Child + 1
                             ' Frees the name "RectEntity" so the next isExportDWG call can add the
@@ -84,19 +83,19 @@ Public Class DWGSeparate_Commands
         Try
 
             If RightNumber = 1 Then
-                Dim F_Ads As New BRAVETIX_FrmNoAds
-                F_Ads._RightFlag = RightNumber
-                Application.ShowModalDialog(F_Ads)
-                If F_Ads.CanGo = False Then
+                Dim F_NoAds As New BRAVETIX_FrmNoAds
+                F_NoAds._RightFlag = RightNumber
+                Application.ShowModalDialog(F_NoAds)
+                If F_NoAds.CanGo = False Then
                     Exit Sub
                 End If
                 Dim IsPrintNumber As Integer = 0
                 '记录总共拆分的图纸张数
-                For a As Integer = 0 To F_Ads.ListBox1.Items.Count - 1
-                    If (RightNumber = 0 And FileLen(F_Ads.ListBox1.Items.Item(a)) > 52428800) Then
+                For a As Integer = 0 To F_NoAds.ListBox1.Items.Count - 1
+                    If (RightNumber = 0 And FileLen(F_NoAds.ListBox1.Items.Item(a)) > 52428800) Then
                         Application.ShowAlertDialog("为了效率考虑，请选择10M以下的文件进行打印!")
                     Else
-                        Dim acDocT As Document = Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager.Open(F_Ads.ListBox1.Items.Item(a), True)
+                        Dim acDocT As Document = Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager.Open(F_NoAds.ListBox1.Items.Item(a), True)
                         Dim acDoc As Autodesk.AutoCAD.Interop.AcadDocument = acDocT.AcadDocument
                         acDoc.Application.ZoomExtents()
                         '处理缺失trx的处理
@@ -105,11 +104,11 @@ Public Class DWGSeparate_Commands
                         Dim FileNumber As Integer = 1
                         Dim IsPrintNumber_Child As Integer = 0
                         '记录每张图纸所拆分的张数
-                        For Each mycachedEntity As IEnvelope In topLevelExtents
+                        For Each frameBox As IEnvelope In topLevelExtents
                             Dim rectEntity As Autodesk.AutoCAD.Interop.AcadSelectionSet
-                            If isExportDWG(mycachedEntity, rectEntity) = True Then
-                                Dim DesFileName As String = GetDesFileName(acDoc, mycachedEntity, FileNumber)
-                                If ExportDWG(acDoc, rectEntity, F_Ads.TextBox1.Text & "\" & DesFileName & ".dwg") Then IsPrintNumber_Child = IsPrintNumber_Child + 1
+                            If isExportDWG(frameBox, rectEntity) = True Then
+                                Dim DesFileName As String = GetDesFileName(acDoc, frameBox, FileNumber)
+                                If ExportDWG(acDoc, rectEntity, F_NoAds.TextBox1.Text & "\" & DesFileName & ".dwg") Then IsPrintNumber_Child = IsPrintNumber_Child + 1
                                 rectEntity.Delete()
                             End If
                         Next
@@ -338,7 +337,6 @@ errLine:
 
     Private Function SeparateDrawing(ByVal doc As Autodesk.AutoCAD.ApplicationServices.Document) As Boolean
         Dim thisDatabase As Database = HostApplicationServices.WorkingDatabase
-        Dim ed As Editor = doc.Editor
         Dim objtrans As Transaction = thisDatabase.TransactionManager.StartTransaction()
         Dim bt As BlockTable = CType(objtrans.GetObject(thisDatabase.BlockTableId, OpenMode.ForRead), BlockTable)
         Dim modelID As ObjectId = bt(BlockTableRecord.ModelSpace)
@@ -359,14 +357,14 @@ errLine:
         ' Keeps only boxes not contained in any other box. Of two identical boxes, which contain
         ' each other, the first is kept.
         For i As Integer = 0 To envs.Count - 1
-            Dim quit As Boolean = False
+            Dim contained As Boolean = False
             For j As Integer = 0 To envs.Count - 1
                 If i <> j AndAlso envs(j).Contains(envs(i)) AndAlso (j < i OrElse Not envs(i).Contains(envs(j))) Then
-                    quit = True
+                    contained = True
                     Exit For
                 End If
             Next
-            If Not quit Then
+            If Not contained Then
                 Me.topLevelExtents.Add(envs(i))
             End If
         Next
@@ -392,7 +390,7 @@ errLine:
             End If
             Dim newEnv As IEnvelope = ToEnvelope(entrec)
             Dim toMergeEnv As IEnvelope = newEnv
-            Dim disjoinedEnvs As New List(Of IEnvelope)()
+            Dim envsToMerge As New List(Of IEnvelope)()
             For Each env As IEnvelope In Me.topLevelExtents
                 Dim intersec As IEnvelope = env.Intersection(toMergeEnv)
                 ' A box joins the new one when they touch at a point (both overlap sides no more
@@ -401,12 +399,12 @@ errLine:
                 If ((Not intersec.IsNull) AndAlso _
                         ((((intersec.MaxX - intersec.MinX) <= 0.00001) And ((intersec.MaxY - intersec.MinY) <= 0.00001)) Or _
                         (intersec.Area > 0.00001)) AndAlso Not TypeOf ent Is BlockReference) Then
-                    disjoinedEnvs.Add(env)
+                    envsToMerge.Add(env)
                 End If
             Next
             ' Every box that was hit is replaced by one union. The result is not re-checked
             ' against the boxes that were not hit.
-            For Each env As IEnvelope In disjoinedEnvs
+            For Each env As IEnvelope In envsToMerge
                 newEnv = newEnv.Union(env)
                 Me.topLevelExtents.Remove(env)
             Next
@@ -420,24 +418,24 @@ errLine:
     ''' when LineZhi is True, so frame borders are built from axis-aligned lines.
     ''' </summary>
     Private Function GetExent3d(ByVal ent As Entity, ByVal LineZhi As Boolean) As Extents3d
-        Dim btitle As Boolean = False
+        Dim givesBox As Boolean = False
         If TypeOf ent Is BlockReference Then
-            btitle = True
+            givesBox = True
         End If
         If TypeOf ent Is Curve Then
-            btitle = True
+            givesBox = True
         End If
         If TypeOf ent Is Line And LineZhi = True Then
             Dim tmpline As Line = TryCast(ent, Line)
             If tmpline.StartPoint.Coordinate(0) <> tmpline.EndPoint.Coordinate(0) And _
                 tmpline.StartPoint.Coordinate(1) <> tmpline.EndPoint.Coordinate(1) Then
-                btitle = False
+                givesBox = False
             End If
         End If
         If TypeOf ent Is Leader Then
-            btitle = False
+            givesBox = False
         End If
-        If btitle Then
+        If givesBox Then
             Try
                 If TypeOf ent Is BlockReference Then
                     Dim tmpBlockRef As BlockReference = TryCast(ent, BlockReference)
