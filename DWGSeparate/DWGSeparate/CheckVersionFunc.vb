@@ -9,8 +9,7 @@ Namespace DWGSeparate
             ' prompting.
             Dim IsNeedUpdate As Integer = obj.CheckVersionForAppRole(strPath, strXmlFileName)
             If IsNeedUpdate > 0 Then
-                Dim OK As Object = MsgBox(strMsgContext, MsgBoxStyle.YesNo, strMsgTitle)
-                If OK = MsgBoxResult.Yes Then
+                If MsgBox(strMsgContext, MsgBoxStyle.YesNo, strMsgTitle) = MsgBoxResult.Yes Then
 
                     ' Collect, wait for finalizers, then trim, so pages freed by finalizers are
                     ' also released.
@@ -37,8 +36,7 @@ Namespace DWGSeparate
             Dim obj As New AUTOCHECK.AppCheck()
             Dim IsNeedUpdate As Integer = obj.CheckVersionForAppRole(strPath, strXmlFileName)
             If IsNeedUpdate > 0 Then
-                Dim OK As Object = MsgBox(strMsgContext, MsgBoxStyle.YesNo, strMsgTitle)
-                If OK = MsgBoxResult.Yes Then
+                If MsgBox(strMsgContext, MsgBoxStyle.YesNo, strMsgTitle) = MsgBoxResult.Yes Then
 
                     FlushMemory()
                     Dim info As New System.Diagnostics.ProcessStartInfo()
