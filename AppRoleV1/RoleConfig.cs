@@ -417,7 +417,7 @@ namespace AppRoleV1
             return ReturnStatus;
         }
 
-        public void Type(Control sender, int p_1, double p_2)
+        public void Type(Control sender, int corner, double tension)
         {
 
             System.Drawing.Drawing2D.GraphicsPath oPath = new System.Drawing.Drawing2D.GraphicsPath();
@@ -425,15 +425,15 @@ namespace AppRoleV1
 
 
             oPath.AddClosedCurve(new System.Drawing.Point[8] {
-                        new System.Drawing.Point(0,p_1),
-                        new System.Drawing.Point(p_1,0),
-                        new System.Drawing.Point(sender.Width-p_1,0),
-                        new System.Drawing.Point(sender.Width,p_1),
-                        new System.Drawing.Point(sender.Width,sender.Height-p_1),
-                        new System.Drawing.Point(sender.Width-p_1,sender.Height),
-                        new System.Drawing.Point(p_1,sender.Height),
-                        new System.Drawing.Point(0,sender.Height-p_1)
-                }, (float)p_2);
+                        new System.Drawing.Point(0,corner),
+                        new System.Drawing.Point(corner,0),
+                        new System.Drawing.Point(sender.Width-corner,0),
+                        new System.Drawing.Point(sender.Width,corner),
+                        new System.Drawing.Point(sender.Width,sender.Height-corner),
+                        new System.Drawing.Point(sender.Width-corner,sender.Height),
+                        new System.Drawing.Point(corner,sender.Height),
+                        new System.Drawing.Point(0,sender.Height-corner)
+                }, (float)tension);
             sender.Region = new System.Drawing.Region(oPath);
         }
         #endregion
