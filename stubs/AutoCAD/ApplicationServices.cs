@@ -5,7 +5,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using Autodesk.AutoCAD.DatabaseServices;
-using Autodesk.AutoCAD.EditorInput;
 using Autodesk.AutoCAD.Interop;
 
 namespace Autodesk.AutoCAD.ApplicationServices
@@ -69,6 +68,5 @@ namespace Autodesk.AutoCAD.ApplicationServices
 
         internal Database Database { get; }
         public AcadDocument AcadDocument { get; }
-        public Editor Editor { get; } = new Editor();
     }
 }
